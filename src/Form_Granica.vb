@@ -1,6 +1,5 @@
 Imports System.Xml.Serialization
 Imports CDNHlmn
-Imports CDNBase
 
 
 Public Class Form_Granica

@@ -92,11 +92,11 @@ Public Module Module_Granica_Prod
             rach_lista(0).Podrozny = podroz
 
             Dim prod_lista As New pl.gov.granica.www.TRachunekListaAsortymentu()
-            Dim kat_lista As pl.gov.granica.www.TLAsortyment() = New pl.gov.granica.www.TLAsortyment(0) {}
+            Dim kat_lista As pl.gov.granica.TLAsortyment() = New pl.gov.granica.TLAsortyment(0) {}
 
             ' Element 0 stays an empty TLAsortyment unless the registry default category is
             ' non-blank.
-            kat_lista(0) = New pl.gov.granica.www.TLAsortyment
+            kat_lista(0) = New pl.gov.granica.TLAsortyment
             If JK_Bibliotekax_4.JK_Rejestry.Rejestr_Odczytaj("Domyslna kategoria dla Granicy", False).ToString.Trim <> "" Then
                 kat_lista(0) = Form_Granica.Kategoria(JK_Bibliotekax_4.JK_Rejestry.Rejestr_Odczytaj("Domyslna kategoria dla Granicy", False))
             End If

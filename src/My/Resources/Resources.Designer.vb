@@ -39,5 +39,10 @@ Namespace My.Resources
                 resourceCulture = value
             End Set
         End Property
+        Friend ReadOnly Property Czerwony() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("Czerwony", resourceCulture), System.Drawing.Bitmap)
+            End Get
+        End Property
     End Module
 End Namespace

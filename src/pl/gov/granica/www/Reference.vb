@@ -800,4 +800,7 @@ Namespace pl.gov.granica.www
         End Property
     End Class
     
+    Public Delegate Sub PrzekazRachunkowTaxFreeDoPoczekalniCompletedEventHandler(ByVal sender As Object, ByVal e As PrzekazRachunkowTaxFreeDoPoczekalniCompletedEventArgs)
+    Public Delegate Sub PobierzPotwierdzenia_MMyyyyCompletedEventHandler(ByVal sender As Object, ByVal e As PobierzPotwierdzenia_MMyyyyCompletedEventArgs)
+    Public Delegate Sub PobierzPotwierdzenia_ddMMyyyyCompletedEventHandler(ByVal sender As Object, ByVal e As PobierzPotwierdzenia_ddMMyyyyCompletedEventArgs)
 End Namespace
