@@ -807,7 +807,7 @@ Public Class Form_Granica
     ''' </summary>
     Public Function Granice(ByVal _Granica As String) As String
         Select Case _Granica
-            Case "01040" : Return "OC w Koroszczynie"
+            Case "301040" : Return "OC w Koroszczynie"
             Case "301050" : Return "OC w Terespolu"
             Case "301060" : Return "OC Drogowy w Terespolu"
             Case "301070" : Return "OC w Sławatyczach"

@@ -75,12 +75,12 @@ Module Module_Granica_Test
 
             Dim item As New pl.gov.granica.TRachunekListaAsortymentu
 
-            ' The list always holds exactly one entry. It stays empty unless the extra-category
-            ' setting is non-blank, and then the default category replaces it.
+            ' The list always holds exactly one entry. It stays empty unless the
+            ' default-category setting is non-blank, and then that category replaces it.
             ReDim listaAsortymentow(0)
             listaAsortymentow(0) = New pl.gov.granica.TLAsortyment()
 
-            If Not JK_Rejestry.Rejestr_Odczytaj("Dodatkowa kategoria dla Granicy", False).ToString.Trim = "" Then
+            If Not JK_Rejestry.Rejestr_Odczytaj("Domyslna kategoria dla Granicy", False).ToString.Trim = "" Then
                 listaAsortymentow(0) = Form_Granica.Kategoria(JK_Rejestry.Rejestr_Odczytaj("Domyslna kategoria dla Granicy", False))
             End If
 

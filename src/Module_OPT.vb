@@ -146,6 +146,7 @@ Public Module Module_OPT
                 Exit Function
             End If
 
+            JK_OPT_Sesja = JK_OPT_Login.CreateSession
             wynik = True
             Module_Form_Status.Form_Status_Dodaj_Opis("Logowanie do Optimy poprawne.")
         Catch ex As Exception

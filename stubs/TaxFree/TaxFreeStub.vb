@@ -1,6 +1,7 @@
 ' Stands in for the Border Guard's TaxFree SOAP service (ModulSprzedazy, SOAP 1.1) on 127.0.0.1: the test and the
 ' production path each keep their own waiting queue of receipts in memory. /stempel is the border officer's stamp,
-' /poczekalnia lists a queue. Any HTTP credentials are accepted (no authentication asked).
+' /poczekalnia lists a queue. The production path asks for HTTP Basic credentials (any are accepted)
+' and keeps the user name with each receipt as Uzytkownik.
 Imports System.Globalization
 Imports System.Net
 Imports System.Text
@@ -14,15 +15,18 @@ Module TaxFreeStub
     Private Kolejki As New Dictionary(Of String, List(Of Dictionary(Of String, String))) From {
         {"test", New List(Of Dictionary(Of String, String))}, {"prod", New List(Of Dictionary(Of String, String))}}
     Private Stemple As Integer
+    Private Uzytkownik As String
     Private Inv As CultureInfo = CultureInfo.InvariantCulture
 
     Sub Main(args As String())
         Dim l As New HttpListener()
         l.Prefixes.Add("http://127.0.0.1:" & args(0) & "/")
+        l.AuthenticationSchemeSelectorDelegate = Function(rq) If(rq.Url.AbsolutePath = "/TaxFree/Services/ModulSprzedazy.php", AuthenticationSchemes.Basic, AuthenticationSchemes.Anonymous)
         l.Start()
         Console.WriteLine("TaxFreeStub: http://127.0.0.1:" & args(0) & "/")
         Do
             Dim c = l.GetContext(), q = c.Request.QueryString, kod = 200, typ = "text/plain", odp As String
+            Uzytkownik = If(c.User Is Nothing, "", c.User.Identity.Name)
             Try
                 Select Case c.Request.Url.AbsolutePath
                     Case "/TaxFree/Services/ModulSprzedazyTest.php"
@@ -67,6 +71,7 @@ Module TaxFreeStub
                         If Not Decimal.TryParse(d("Wartosc"), NumberStyles.Number, Inv, Nothing) Then Throw New Exception("Rachunek " & nr & ": zła Wartosc")
                         If Not Date.TryParseExact(d("DataWystawienia"), "yyyy-MM-dd", Inv, DateTimeStyles.None, Nothing) Then Throw New Exception("Rachunek " & nr & ": zła DataWystawienia")
                         If kolejka.Concat(nowe).Any(Function(x) x("NrRachunku") = nr) Then Throw New Exception("Rachunek " & nr & " już jest w poczekalni")
+                        If Uzytkownik <> "" Then d("Uzytkownik") = Uzytkownik
                         nowe.Add(d)
                     Next
                     kolejka.AddRange(nowe)
