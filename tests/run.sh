@@ -6,4 +6,4 @@ cd "$(dirname "$0")/.."
 dotnet build JKGranicaTaxFree.slnx -nologo -v q
 export MONO_IOMAP=all
 exe=tests/bin/Debug/net48/JKGranicaTaxFree.Tests.exe
-if [ -n "${DISPLAY:-}" ]; then mono "$exe"; else xvfb-run -a -s "-screen 0 1280x1024x24" mono "$exe"; fi
+if [ -n "${DISPLAY:-}" ]; then mono "$exe" "$@"; else xvfb-run -a -s "-screen 0 1280x1024x24" mono "$exe" "$@"; fi
