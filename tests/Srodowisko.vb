@@ -63,7 +63,12 @@ Public Module Srodowisko
         Zamknij()
         JK_Granica_TaxFree_Opt.My.MyProject.Forms.Form2 = Nothing
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            f.Dispose()
+            If TypeOf f Is JK_Bibliotekax_4.JK_Form_Status Then
+                CType(f, JK_Bibliotekax_4.JK_Form_Status).RTB_Opis.Clear() ' the program keeps its status window
+                f.Hide()
+            Else
+                f.Dispose()
+            End If
         Next
         SqlConnection.ClearAllPools()
         For Each p As Process In Procesy
