@@ -55,6 +55,7 @@ Public Module Srodowisko
         JK_Bibliotekax_4.Module_JK_Licencja._Czy_Wersja_Demo = True
         JK_Bibliotekax_4.Module_JK_Licencja._Licencja_WersjaNr = 1
         JK_Granica_TaxFree_Opt.Module_OPT.JK_OPT_Nieokreslony = Nothing
+        JK_Bibliotekax_4.JK_Module1.DGV_Par_Dodatkowe = New ArrayList
     End Sub
 
     ''' <summary>Closes every window and stops the stand-ins.</summary>
@@ -104,6 +105,9 @@ Public Module Srodowisko
 
     ''' <summary>Closes the main window, as the user does before the next start.</summary>
     Public Sub Zamknij()
+        For Each g As JK_Granica_TaxFree_Opt.Form_Granica In Application.OpenForms.OfType(Of JK_Granica_TaxFree_Opt.Form_Granica).ToList()
+            g.NotifyIcon1.Visible = False ' Mono's tray icon, once it has shown a balloon, fails in its finalizer unless hidden first
+        Next
         JK_Granica_TaxFree_Opt.My.MyProject.Forms.Form_Granica = Nothing
     End Sub
 

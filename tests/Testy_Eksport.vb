@@ -82,6 +82,8 @@ Public Class Testy_Eksport
     End Sub
 
     Public Sub Test_Form2_wybor_przejscia()
+        Bez_Ostrzezenia()
+        Start()
         Dim id As Integer = Dokument("TF/1/2026", "2026-01-05")
         Obsluz("Form2", Sub(f)
                             Dim f2 As Form2 = f
@@ -121,6 +123,8 @@ Public Class Testy_Eksport
     End Sub
 
     Public Sub Test_Podrozny_i_waluta()
+        Bez_Ostrzezenia()
+        Start()
         Module_Granica_Test.Wyslij_Test(Dokument("TF/1", "2026-01-05", nazwa:="Anna Maria Nowak", waluta:=Nothing), True)
         Module_Granica_Test.Wyslij_Test(Dokument("TF/2", "2026-01-05", nazwa:="Madonna", waluta:=" "), True)
         Dim k = Kolejka("test")
@@ -132,6 +136,9 @@ Public Class Testy_Eksport
     End Sub
 
     Public Sub Test_Wystawca_z_CDN_Firma()
+        Parametr("Użytkownik", "sprzedawca1")
+        Bez_Ostrzezenia()
+        Start()
         Dim id As Integer = Dokument("TF/1", "2026-01-05")
         For Each w As Object() In {New Object() {1156, "Pieczątka - nazwa", "Sklep ABC"}, New Object() {1101, "NIP", "526-025-02 74"},
                                    New Object() {1118, "REGON", "012345678"}, New Object() {1149, "Pieczątka - ulica", "Długa 5"},
@@ -148,7 +155,8 @@ Public Class Testy_Eksport
     End Sub
 
     Public Sub Test_Kategoria_i_przejscie()
-        Dim g As Form_Granica = JK_Granica_TaxFree_Opt.My.MyProject.Forms.Form_Granica
+        Bez_Ostrzezenia()
+        Dim g As Form_Granica = Start()
         Rowne(pl.gov.granica.TLAsortyment.RTV, g.Kategoria(" rtv "), "a listed category")
         Rowne(pl.gov.granica.TLAsortyment.AGD, g.Kategoria("meble"), "an unlisted one")
         Rowne("OC w Koroszczynie", g.Granice("301040"), "Koroszczyn")

@@ -20,10 +20,10 @@ Public Class Testy_Import
     End Function
 
     Public Sub Test_Potwierdzenia_miesiaca()
-        Wyslany("TF/1/2026", "2012-03-15")
-        Wyslany("TF/2/2026", "2012-04-01")
         Bez_Ostrzezenia()
         Dim g As Form_Granica = Start()
+        Wyslany("TF/1/2026", "2012-03-15")
+        Wyslany("TF/2/2026", "2012-04-01")
         g.Button_Odswiez_Import.PerformClick()
         Rowne("TF/1/2026@2012-03-15", Import(g), "the month's confirmations")
         g.TextBox_Szukaj_Import.Text = "tf/9"
@@ -33,9 +33,10 @@ Public Class Testy_Import
 
     Public Sub Test_Potwierdzenia_produkcyjne_za_licencja()
         Parametr("Tryb testowy <Tak/Nie>", "Nie")
+        Parametr("Użytkownik", "sprzedawca1")
+        Dim g As Form_Granica = Start()
         Module_Granica_Prod.Wyslij_Prod(Dokument("TF/1/2026", "2026-01-05"), True)
         Stempel("prod", "TF/1/2026", "311070", Today.ToString("yyyy-MM-dd"))
-        Dim g As Form_Granica = Start()
         g.Button_Odswiez_Import.PerformClick()
         Rowne("", Import(g), "nothing in the demo")
         g.demo = False
@@ -45,9 +46,9 @@ Public Class Testy_Import
     End Sub
 
     Public Sub Test_Importuj_konczy_sie_odmowa_HASP()
-        Dim id As Integer = Wyslany("TF/1/2026", "2012-03-15")
         Bez_Ostrzezenia()
         Dim g As Form_Granica = Start()
+        Dim id As Integer = Wyslany("TF/1/2026", "2012-03-15")
         g.Button_Importuj.PerformClick()
         Rowne("TF/1/2026@2012-03-15", Import(g), "the month's confirmations")
         Sprawdz(Status().Contains("HASP"), "the HASP refusal: " & Status())
@@ -57,13 +58,13 @@ Public Class Testy_Import
 
     Public Sub Test_Potwierdz_TF_za_licencja()
         Parametr("Czy zatwierdzac TF w buforze podczas pobierania potwierdzenia <Tak/Nie>", "Tak")
+        Bez_Ostrzezenia()
+        Dim g As Form_Granica = Start()
         Dim a As Integer = Wyslany("TF/1/2026", "2012-03-15")
         Sql("UPDATE CDN.TraNag SET TrN_Bufor = 1 WHERE TrN_TrNID = @p0", a)
         Dim b As Integer = Wyslany("TF/2/2026", "2012-03-16")
         Sql("UPDATE CDN.TraNag SET TrN_TaxFreePotwierdzony = 1 WHERE TrN_TrNID = @p0", b)
         Sql("DELETE FROM CDN.TraNag WHERE TrN_TrNID = @p0", Wyslany("TF/3/2026", "2012-03-17"))
-        Bez_Ostrzezenia()
-        Dim g As Form_Granica = Start()
         g.Button_Odswiez_Import.PerformClick()
         JK_Bibliotekax_4.Module_JK_Licencja._Czy_Wersja_Demo = False
         Module_OPT.JK_OPT_Login = New CDNBase.Application().Login("ADMIN", "", "Firma")
@@ -78,16 +79,17 @@ Public Class Testy_Import
     End Sub
 
     Public Sub Test_Automatyczny_eksport_i_import()
+        Bez_Ostrzezenia()
+        Dim g As Form_Granica = Start()
         Wyslany("TF/0/2026", "2012-03-10")
         Dokument("TF/1/2026", "2026-01-05")
         Dokument("TF/2/2026", "2026-01-06")
-        Bez_Ostrzezenia()
         Dim okno As Boolean = False
         Obsluz("Form2", Sub(f)
                             okno = True
                             f.Close()
                         End Sub)
-        Dim g As Form_Granica = Start()
+        g.Button_Odswiez.PerformClick()
         g.NumericUpDown1.Value = 120
         g.CheckBox1.Checked = True
         g.CheckBox2.Checked = True
@@ -120,6 +122,8 @@ Public Class Testy_Import
     End Sub
 
     Public Sub Test_Dodaj_kontrahenta()
+        Bez_Ostrzezenia()
+        Start()
         Module_OPT.JK_OPT_Login = New CDNBase.Application().Login("ADMIN", "", "Firma")
         Dim nazwa As String = New String("A"c, 50) & New String("B"c, 50) & "CCC"
         Dim k As Object = Module_OPT.JK_OPT_Dodaj_KNT(False, False, "", "526-025-02-74", nazwa, "80-001", "Gdańsk", "Długa 5")

@@ -1,3 +1,5 @@
+-- Optima's tables for the SQL Server stand-in (stubs/SqlServer), with the columns that the program and the
+-- Optima stand-in use; applied when the stand-in starts on a new data file. No documents are seeded.
 CREATE TABLE CDN.TraNag (
 TrN_TrNID int IDENTITY(1,1) NOT NULL,
 TrN_NumerPelny nvarchar(30),
