@@ -96,6 +96,11 @@ Public Module Srodowisko
         Next
     End Sub
 
+    ''' <summary>Closes the program's message windows (the test-mode warning, the demo notice).</summary>
+    Public Sub Bez_Ostrzezenia()
+        Obsluz("JK_Komunikat", Sub(f) f.Close())
+    End Sub
+
     ''' <summary>The main window as the program starts it: My.Forms' Form_Granica, shown.</summary>
     Public Function Start() As JK_Granica_TaxFree_Opt.Form_Granica
         Start = JK_Granica_TaxFree_Opt.My.MyProject.Forms.Form_Granica

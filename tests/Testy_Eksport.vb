@@ -3,10 +3,6 @@
 Imports JK_Granica_TaxFree_Opt
 
 Public Class Testy_Eksport
-    Private Sub Bez_Ostrzezenia()
-        Obsluz("JK_Komunikat", Sub(f) f.Close())
-    End Sub
-
     Private Function Numery(g As Form_Granica) As String
         Return String.Join(",", g.DGV_Dok_Eksport.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("DGV_Dokument").Value & r.Cells("DGV_Dokument_Bufor").Value))
     End Function

@@ -3,10 +3,6 @@
 Imports JK_Granica_TaxFree_Opt
 
 Public Class Testy_Import
-    Private Sub Bez_Ostrzezenia()
-        Obsluz("JK_Komunikat", Sub(f) f.Close())
-    End Sub
-
     ''' <summary>A document sent to the test queue and stamped by the officer.</summary>
     Private Function Wyslany(nr As String, data As String) As Integer
         Wyslany = Dokument(nr, "2026-01-05")
