@@ -15,7 +15,6 @@ Module TaxFreeStub
     Private Kolejki As New Dictionary(Of String, List(Of Dictionary(Of String, String))) From {
         {"test", New List(Of Dictionary(Of String, String))}, {"prod", New List(Of Dictionary(Of String, String))}}
     Private Stemple As Integer
-    Private Uzytkownik As String
     Private Inv As CultureInfo = CultureInfo.InvariantCulture
 
     Sub Main(args As String())
@@ -26,13 +25,12 @@ Module TaxFreeStub
         Console.WriteLine("TaxFreeStub: http://127.0.0.1:" & args(0) & "/")
         Do
             Dim c = l.GetContext(), q = c.Request.QueryString, kod = 200, typ = "text/plain", odp As String
-            Uzytkownik = If(c.User Is Nothing, "", c.User.Identity.Name)
             Try
                 Select Case c.Request.Url.AbsolutePath
                     Case "/TaxFree/Services/ModulSprzedazyTest.php"
-                        typ = "text/xml" : odp = Soap(c.Request, Kolejki("test"), kod)
+                        typ = "text/xml" : odp = Soap(c, Kolejki("test"), kod)
                     Case "/TaxFree/Services/ModulSprzedazy.php"
-                        typ = "text/xml" : odp = Soap(c.Request, Kolejki("prod"), kod)
+                        typ = "text/xml" : odp = Soap(c, Kolejki("prod"), kod)
                     Case "/stempel"
                         odp = Stempel(Kolejki(q("sciezka")), q)
                         If odp Is Nothing Then kod = 404 : odp = "Brak rachunku " & q("nr") & " w poczekalni"
@@ -53,10 +51,10 @@ Module TaxFreeStub
         Loop
     End Sub
 
-    Function Soap(rq As HttpListenerRequest, kolejka As List(Of Dictionary(Of String, String)), ByRef kod As Integer) As String
+    Function Soap(c As HttpListenerContext, kolejka As List(Of Dictionary(Of String, String)), ByRef kod As Integer) As String
         Dim wynik As XElement
         Try
-            Dim op = XDocument.Load(rq.InputStream).<soap:Envelope>.<soap:Body>.Elements().FirstOrDefault()
+            Dim op = XDocument.Load(c.Request.InputStream).<soap:Envelope>.<soap:Body>.Elements().FirstOrDefault()
             If op Is Nothing OrElse op.Name.Namespace <> GetXmlNamespace(tf) Then Throw New Exception("Brak operacji TaxFree w soap:Body")
             Select Case op.Name.LocalName
                 Case "PrzekazRachunkowTaxFreeDoPoczekalni"
@@ -71,7 +69,7 @@ Module TaxFreeStub
                         If Not Decimal.TryParse(d("Wartosc"), NumberStyles.Number, Inv, Nothing) Then Throw New Exception("Rachunek " & nr & ": zła Wartosc")
                         If Not Date.TryParseExact(d("DataWystawienia"), "yyyy-MM-dd", Inv, DateTimeStyles.None, Nothing) Then Throw New Exception("Rachunek " & nr & ": zła DataWystawienia")
                         If kolejka.Concat(nowe).Any(Function(x) x("NrRachunku") = nr) Then Throw New Exception("Rachunek " & nr & " już jest w poczekalni")
-                        If Uzytkownik <> "" Then d("Uzytkownik") = Uzytkownik
+                        If c.User IsNot Nothing Then d("Uzytkownik") = c.User.Identity.Name
                         nowe.Add(d)
                     Next
                     kolejka.AddRange(nowe)
