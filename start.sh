@@ -11,6 +11,6 @@ mono stubs/SqlServer/bin/Debug/net48/SqlServerStub.exe 14330 "$PWD/stubs/SqlServ
 mono stubs/TaxFree/bin/Debug/net48/TaxFreeStub.exe 18089 & soap=$!
 trap 'kill $sql $soap 2>/dev/null' EXIT
 sleep 2
-export MONO_IOMAP=all
+export MONO_IOMAP=all FONTCONFIG_FILE="$PWD/fonts.conf" # Windows Forms' default font at its designed size
 export CDN_OPTIMA_POLACZENIE="Data Source=127.0.0.1,14330;Initial Catalog=CDN_Firma;User ID=sa;Password=sa"
 if [ -n "${DISPLAY:-}" ]; then mono "$out/JKGranicaTaxFreeOpt.exe"; else xvfb-run -a -s "-screen 0 1280x1024x24" mono "$out/JKGranicaTaxFreeOpt.exe"; fi

@@ -4,7 +4,7 @@ Public Class Form_Pusta
     Public WithEvents SS_Gorny As New StatusStrip With {.Dock = DockStyle.Top, .SizingGrip = False}
     Public WithEvents SS_Dolny As New StatusStrip
     Public WithEvents TSL_Status As New ToolStripStatusLabel
-    Public WithEvents _Form_Opcje As New Button With {.Text = "Opcje", .AutoSize = True}
+    Public WithEvents _Form_Opcje As New Button With {.Text = "Opcje", .AutoSize = True, .Font = Control.DefaultFont} ' czcionka paska nie mieści się pod Mono w wysokości przycisku
 
     Public Sub New()
         SS_Dolny.Items.Add(TSL_Status)
@@ -15,6 +15,13 @@ Public Class Form_Pusta
 
     Protected Overrides Sub OnLoad(e As EventArgs)
         _Form_Opcje.Location = SS_Gorny.Items(0).Bounds.Location ' przycisk zostaje w pasku, choć projektant pochodnej ustawia mu Location
+        ' Jak w .NET: w TableLayoutPanel bez wierszy procentowych wolne miejsce bierze ostatni wiersz (Mono daje je wierszom AutoSize).
+        For Each t As TableLayoutPanel In Controls.OfType(Of TableLayoutPanel)()
+            If t.RowStyles.Count > 0 AndAlso Not t.RowStyles.Cast(Of RowStyle).Any(Function(w) w.SizeType = SizeType.Percent) Then
+                t.RowStyles(t.RowStyles.Count - 1).SizeType = SizeType.Percent
+                t.RowStyles(t.RowStyles.Count - 1).Height = 100
+            End If
+        Next
         MyBase.OnLoad(e)
     End Sub
 

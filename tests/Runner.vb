@@ -12,6 +12,7 @@ Module Runner
                 If args.Length > 0 AndAlso Not args.Any(Function(a) nazwa.Contains(a)) Then Continue For
                 Dim straz As New Threading.Timer(Sub()
                                                      Console.WriteLine("TIMEOUT " & nazwa)
+                                                     Srodowisko.Zatrzymaj()
                                                      Environment.Exit(2)
                                                  End Sub, Nothing, 180000, -1)
                 Try

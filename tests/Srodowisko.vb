@@ -72,7 +72,12 @@ Public Module Srodowisko
             End If
         Next
         SqlConnection.ClearAllPools()
-        For Each p As Process In Procesy
+        Zatrzymaj()
+    End Sub
+
+    ''' <summary>Stops the stand-ins, also from the runner's watchdog.</summary>
+    Public Sub Zatrzymaj()
+        For Each p As Process In Procesy.ToList()
             If Not p.HasExited Then p.Kill()
             p.WaitForExit()
         Next

@@ -108,8 +108,9 @@ Public Class Testy_Import
         Bez_Ostrzezenia()
         Dim g As Form_Granica = Start()
         g.WindowState = FormWindowState.Minimized
-        For i As Integer = 1 To 40
+        For i As Integer = 1 To 200 ' the window manager minimises it in its own time, slower on a busy machine
             Application.DoEvents()
+            If Not g.ShowInTaskbar Then Exit For
             Threading.Thread.Sleep(50)
         Next
         Sprawdz(Not g.ShowInTaskbar, "a minimised window leaves the taskbar")

@@ -23,6 +23,15 @@ Public Class Testy_Start
         Rowne(1, Sql("SELECT * FROM CDN.JK_Granica_TaxFree").Rows.Count, "rows kept by the second start")
     End Sub
 
+    Public Sub Test_Okno_w_projektowanej_skali()
+        Bez_Ostrzezenia()
+        Dim g As Form_Granica = Start()
+        Rowne(New SizeF(6, 13), g.CurrentAutoScaleDimensions, "the default font under fonts.conf measures as designed")
+        Dim t As TableLayoutPanel = g.TableLayoutPanel1, w As Integer() = t.GetRowHeights()
+        Rowne("95 230", w(0) & " " & w(1), "the fixed and the grids' rows")
+        Rowne(t.ClientSize.Height - 95 - 230 - 4, w(2), "the buttons' row takes the rest, as in .NET")
+    End Sub
+
     Public Sub Test_Opcje_zapisuja_parametr()
         Dokument("TF/1/2026", "2026-01-05")
         Dokument("TF/2/2026", "2026-03-05")

@@ -1,7 +1,7 @@
 ' Stands in for the Border Guard's TaxFree SOAP service (ModulSprzedazy, SOAP 1.1) on 127.0.0.1: the test and the
 ' production path each keep their own waiting queue of receipts in memory. /stempel is the border officer's stamp,
-' /poczekalnia lists a queue. The production path asks for HTTP Basic credentials (any are accepted)
-' and keeps the user name with each receipt as Uzytkownik.
+' /poczekalnia lists a queue. The production path asks for HTTP Basic credentials (any are accepted): it reads
+' the whole request first and answers 401 only then, and keeps the user name with each receipt as Uzytkownik.
 Imports System.Globalization
 Imports System.Net
 Imports System.Text
@@ -20,7 +20,6 @@ Module TaxFreeStub
     Sub Main(args As String())
         Dim l As New HttpListener()
         l.Prefixes.Add("http://127.0.0.1:" & args(0) & "/")
-        l.AuthenticationSchemeSelectorDelegate = Function(rq) If(rq.Url.AbsolutePath = "/TaxFree/Services/ModulSprzedazy.php", AuthenticationSchemes.Basic, AuthenticationSchemes.Anonymous)
         l.Start()
         Console.WriteLine("TaxFreeStub: http://127.0.0.1:" & args(0) & "/")
         Do
@@ -30,7 +29,7 @@ Module TaxFreeStub
                     Case "/TaxFree/Services/ModulSprzedazyTest.php"
                         typ = "text/xml" : odp = Soap(c, Kolejki("test"), kod)
                     Case "/TaxFree/Services/ModulSprzedazy.php"
-                        typ = "text/xml" : odp = Soap(c, Kolejki("prod"), kod)
+                        typ = "text/xml" : odp = Soap(c, Kolejki("prod"), kod, True)
                     Case "/stempel"
                         odp = Stempel(Kolejki(q("sciezka")), q)
                         If odp Is Nothing Then kod = 404 : odp = "Brak rachunku " & q("nr") & " w poczekalni"
@@ -51,10 +50,20 @@ Module TaxFreeStub
         Loop
     End Sub
 
-    Function Soap(c As HttpListenerContext, kolejka As List(Of Dictionary(Of String, String)), ByRef kod As Integer) As String
-        Dim wynik As XElement
+    Function Soap(c As HttpListenerContext, kolejka As List(Of Dictionary(Of String, String)), ByRef kod As Integer, Optional logowanie As Boolean = False) As String
+        Dim wynik As XElement, tresc As New IO.MemoryStream, uzytkownik As String = Nothing
+        c.Request.InputStream.CopyTo(tresc)
+        tresc.Position = 0
+        If logowanie Then
+            Dim a As String = If(c.Request.Headers("Authorization"), "")
+            If Not a.StartsWith("Basic ", StringComparison.OrdinalIgnoreCase) Then
+                kod = 401 : c.Response.AddHeader("WWW-Authenticate", "Basic realm=""TaxFree""")
+                Return "Brak danych logowania"
+            End If
+            uzytkownik = Encoding.UTF8.GetString(Convert.FromBase64String(a.Substring(6).Trim())).Split(":"c)(0)
+        End If
         Try
-            Dim op = XDocument.Load(c.Request.InputStream).<soap:Envelope>.<soap:Body>.Elements().FirstOrDefault()
+            Dim op = XDocument.Load(tresc).<soap:Envelope>.<soap:Body>.Elements().FirstOrDefault()
             If op Is Nothing OrElse op.Name.Namespace <> GetXmlNamespace(tf) Then Throw New Exception("Brak operacji TaxFree w soap:Body")
             Select Case op.Name.LocalName
                 Case "PrzekazRachunkowTaxFreeDoPoczekalni"
@@ -69,7 +78,7 @@ Module TaxFreeStub
                         If Not Decimal.TryParse(d("Wartosc"), NumberStyles.Number, Inv, Nothing) Then Throw New Exception("Rachunek " & nr & ": zła Wartosc")
                         If Not Date.TryParseExact(d("DataWystawienia"), "yyyy-MM-dd", Inv, DateTimeStyles.None, Nothing) Then Throw New Exception("Rachunek " & nr & ": zła DataWystawienia")
                         If kolejka.Concat(nowe).Any(Function(x) x("NrRachunku") = nr) Then Throw New Exception("Rachunek " & nr & " już jest w poczekalni")
-                        If c.User IsNot Nothing Then d("Uzytkownik") = c.User.Identity.Name
+                        If uzytkownik IsNot Nothing Then d("Uzytkownik") = uzytkownik
                         nowe.Add(d)
                     Next
                     kolejka.AddRange(nowe)
