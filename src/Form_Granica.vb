@@ -187,11 +187,11 @@ Public Class Form_Granica
         ' Test or production mode is read from the registry on every tick, so changing the
         ' parameter takes effect without a restart. Export always runs before import.
         If JK_Bibliotekax_4.JK_Rejestry.Rejestr_Odczytaj("Tryb testowy <Tak/Nie>", False).ToString.ToUpper <> "TAK" Then
-            If CheckBox1.Checked = True Then Eksportuj_Dane()
+            If CheckBox1.Checked = True Then Eksportuj_Dane() : Timer1.Enabled = False ' the export restarts Timer1 at its end
 
             If CheckBox2.Checked = True Then Importuj_Dane(False)
         Else
-            If CheckBox1.Checked = True Then Eksportuj_Dane_Test()
+            If CheckBox1.Checked = True Then Eksportuj_Dane_Test() : Timer1.Enabled = False ' the export restarts Timer1 at its end
 
             If CheckBox2.Checked = True Then Importuj_Dane_Test(False)
 
@@ -770,7 +770,7 @@ Public Class Form_Granica
     ''' checkbox cell itself.
     ''' </summary>
     Private Sub DGV_Dok_Eksport_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DGV_Dok_Eksport.CellClick
-        If e.ColumnIndex = 1 Then DGV_Dok_Eksport.Rows(e.RowIndex).Cells(1).Value = Not DGV_Dok_Eksport.Rows(e.RowIndex).Cells(1).Value
+        If e.ColumnIndex = 1 And e.RowIndex >= 0 Then DGV_Dok_Eksport.Rows(e.RowIndex).Cells(1).Value = Not DGV_Dok_Eksport.Rows(e.RowIndex).Cells(1).Value
 
     End Sub
 

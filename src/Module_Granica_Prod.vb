@@ -206,9 +206,9 @@ Public Module Module_Granica_Prod
             Catch ex As Exception
                 Form_Granica.blad = "Import z błędami!" & vbCrLf & ex.Message
                 If IsNothing(ex.InnerException) Then
-                    GenerujDokumenty.Komun("#CEksport z błędami! " & vbCrLf & ex.Message)
+                    GenerujDokumenty.Komun("#CImport z błędami! " & vbCrLf & ex.Message)
                 Else
-                    GenerujDokumenty.Komun("#CEksport z błędami! " & vbCrLf & ex.Message & vbCrLf & JK_Bibliotekax_4.Module_JK_Funkcje.JK_Nothing(ex.InnerException.Message, ""))
+                    GenerujDokumenty.Komun("#CImport z błędami! " & vbCrLf & ex.Message & vbCrLf & JK_Bibliotekax_4.Module_JK_Funkcje.JK_Nothing(ex.InnerException.Message, ""))
                 End If
                 _Zwrot = Nothing
             End Try

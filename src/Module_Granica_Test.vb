@@ -58,7 +58,7 @@ Module Module_Granica_Test
             Dim poda As New pl.gov.granica.TPodrozny()
             ' The name is split at the first space, so "Anna Maria Nowak" gives Imie "Anna" and
             ' Nazwisko "Maria Nowak". With no space, or a leading space, both stay empty.
-            If InStr(Tabela_pom.Rows(0).Item("TrN_PodNazwa1"), " ") > 1 Then
+            If InStr(JK_Null(Tabela_pom.Rows(0).Item("TrN_PodNazwa1"), ""), " ") > 1 Then
                 poda.Imie = Mid(JK_Null(Tabela_pom.Rows(0).Item("TrN_PodNazwa1"), ""), 1, InStr(JK_Null(Tabela_pom.Rows(0).Item("TrN_PodNazwa1"), ""), " ") - 1)
             Else
                 poda.Imie = ""
@@ -175,9 +175,9 @@ Module Module_Granica_Test
         Catch e As Exception
             Form_Granica.blad = "Import z błędami!" & vbCrLf & e.Message
             If Not IsNothing(e.InnerException) Then
-                GenerujDokumenty.Komun("#C" & "Eksport z błędami! " & vbCrLf & e.Message & vbCrLf & e.InnerException.Message)
+                GenerujDokumenty.Komun("#C" & "Import z błędami! " & vbCrLf & e.Message & vbCrLf & e.InnerException.Message)
             Else
-                GenerujDokumenty.Komun("#C" & "Eksport z błędami! " & vbCrLf & e.Message)
+                GenerujDokumenty.Komun("#C" & "Import z błędami! " & vbCrLf & e.Message)
             End If
             Odbierz_Test = Nothing
         End Try

@@ -159,6 +159,7 @@ Public Module Module_OPT
     Public Sub Wylogowanie()
         Try
             JK_OPT_Login = Nothing
+            JK_OPT_Nieokreslony = Nothing
             JK_OPT_Application.UnlockApp()
             JK_OPT_Application = Nothing
             Module_Form_Status.Form_Status_Dodaj_Opis("Wylogowano z Optimy.")
@@ -169,7 +170,7 @@ Public Module Module_OPT
     ' Zwraca kontrahenta !NIEOKREŚLONY!
     '-----------------------------------------------------------------------------
     Public Function JK_OPT_Uzyj_KNT_Nieokreslony(_czy_Dodatkowe As Boolean, _Dodatkowe As String, _NIP As String, _Nazwa As String, _KodPocztowy As String, _Miasto As String, _Ulica As String) As Object
-        ' The !NIEOKREŚLONY! record is fetched once and cached. Every later call edits and returns
+        ' The !NIEOKREŚLONY! record is fetched once per login and cached. Every later call edits and returns
         ' that same object, so a caller keeping an earlier result sees the newest NIP, name and
         ' address.
         If IsNothing(JK_OPT_Nieokreslony) Then
@@ -228,6 +229,14 @@ Public Module Module_OPT
                         _NIP_A = ""
                         Kontrahent = JK_OPT_Uzyj_KNT_Nieokreslony(_czy_Dodatkowe, _Dodatkowe, _NIP, _Nazwa, _KodPocztowy, _Miasto, _Ulica)
                     Else
+                        ' A customer already saved under this NIP is used as it stands.
+                        Dim Istniejacy As Object = Nothing
+                        Try
+                            Istniejacy = Objekt.CreateObject("CDN.Kontrahenci").Item("Knt_Kod='" & _NIP_A.Replace("'", "''") & "'")
+                        Catch ex As Exception
+                        End Try
+                        If Not IsNothing(Istniejacy) Then Return Istniejacy
+
                         Kontrahent.Akronim = _NIP_A
                         Kontrahent.NipE = _NIP_A
 

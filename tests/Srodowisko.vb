@@ -129,7 +129,7 @@ Public Module Srodowisko
     Public Function Dokument(nr As String, data As String, Optional bufor As Integer = 0, Optional waluta As Object = "EUR",
                              Optional nazwa As String = "Jan Kowalski", Optional rodzaj As Integer = 345000) As Integer
         Dokument = CInt(Sql("INSERT INTO CDN.TraNag (TrN_NumerPelny, TrN_Rodzaj, TrN_TypDokumentu, TrN_Bufor, TrN_DataDok, TrN_RazemBrutto, TrN_RazemBruttoWal, TrN_Waluta, TrN_PodNazwa1, TrN_PodAdres2) " &
-                                "VALUES (@p0, @p1, 345, @p2, @p3, 99.5, 25.25, @p4, @p5, 'AB123456'); SELECT SCOPE_IDENTITY() AS id", nr, rodzaj, bufor, CDate(data), If(waluta, DBNull.Value), nazwa).Rows(0)(0))
+                                "VALUES (@p0, @p1, 345, @p2, @p3, 99.5, 25.25, @p4, @p5, 'AB123456'); SELECT SCOPE_IDENTITY() AS id", nr, rodzaj, bufor, CDate(data), If(waluta, DBNull.Value), If(nazwa, DBNull.Value)).Rows(0)(0))
         Sql("INSERT INTO CDN.TraElem (TrE_TrNId, TrE_WartoscBruttoWal) VALUES (@p0, 25.25)", Dokument)
     End Function
 

@@ -32,6 +32,7 @@ Public Class Testy_Eksport
         Dokument("TF/2/2026", "2026-01-06")
         Bez_Ostrzezenia()
         Dim g As Form_Granica = Start()
+        Zaznacz(g, -1) ' a click on the tick column's header
         Zaznacz(g, 0)
         Obsluz("Form2", Sub(f)
                             Dim f2 As Form2 = f
@@ -123,10 +124,12 @@ Public Class Testy_Eksport
         Start()
         Module_Granica_Test.Wyslij_Test(Dokument("TF/1", "2026-01-05", nazwa:="Anna Maria Nowak", waluta:=Nothing), True)
         Module_Granica_Test.Wyslij_Test(Dokument("TF/2", "2026-01-05", nazwa:="Madonna", waluta:=" "), True)
+        Module_Granica_Test.Wyslij_Test(Dokument("TF/3", "2026-01-05", nazwa:=Nothing), True)
         Dim k = Kolejka("test")
         Rowne("Anna", k(0)("Podrozny/Imie"), "first name up to the first space")
         Rowne("Maria Nowak", k(0)("Podrozny/Nazwisko"), "last name after it")
         Rowne("", k(1)("Podrozny/Imie") & k(1)("Podrozny/Nazwisko"), "no space, no split")
+        Rowne("", k(2)("Podrozny/Imie") & k(2)("Podrozny/Nazwisko"), "no name")
         Rowne("PLN", k(0)("KodWaluty"), "no currency")
         Rowne("PLN", k(1)("KodWaluty"), "a blank currency")
     End Sub

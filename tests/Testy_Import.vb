@@ -129,6 +129,9 @@ Public Class Testy_Import
         Rowne(New String("B"c, 50), r("Knt_Nazwa2"), "the name split over Nazwa1-3")
         Rowne("CCC", r("Knt_Nazwa3"), "Nazwa3")
         Rowne("Gdańsk", r("Knt_Miasto"), "the address")
+        k = Module_OPT.JK_OPT_Dodaj_KNT(False, False, "", "5260250274", "Jan Nowak", "00-950", "Warszawa", "Prosta 2")
+        Rowne("5260250274", k.Akronim, "a NIP already saved gives that customer")
+        Rowne(nazwa.Substring(0, 50), k.Nazwa1, "as it stands")
         k = Module_OPT.JK_OPT_Dodaj_KNT(False, True, "Kijów, Obca 1", "5260250275", "Iwan Petrenko", "", "", "")
         Rowne("!NIEOKREŚLONY!", k.Akronim, "an invalid NIP")
         Rowne("Iwan Petrenko", k.Nazwa1, "with the given name")
@@ -138,5 +141,10 @@ Public Class Testy_Import
         Rowne("!NIEOKREŚLONY!", k.Akronim, "no NIP")
         Rowne("Warszawa", k.Adres.Miasto, "with the given address")
         Sprawdz(Status().Contains("(brak NIP-u): Jan Nowak"), "reported")
+        Module_OPT.Wylogowanie()
+        Module_OPT.JK_OPT_Application = New CDNBase.Application()
+        Module_OPT.JK_OPT_Login = Module_OPT.JK_OPT_Application.Login("ADMIN", "", "Firma")
+        k = Module_OPT.JK_OPT_Dodaj_KNT(True, True, "Lwów", "", "Olga", "", "", "")
+        Rowne("", k.Adres.Miasto & "", "after a new login, the generic customer read again, not the old one's address")
     End Sub
 End Class

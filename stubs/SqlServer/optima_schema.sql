@@ -38,6 +38,7 @@ Knt_NipE nvarchar(20),
 Knt_Finalny int NOT NULL DEFAULT 0,
 Knt_Nazwa1 nvarchar(50), Knt_Nazwa2 nvarchar(50), Knt_Nazwa3 nvarchar(50),
 Knt_Ulica nvarchar(40), Knt_KodPocztowy nvarchar(10), Knt_Miasto nvarchar(40), Knt_Dodatkowe nvarchar(1024),
-CONSTRAINT PK_Kontrahenci PRIMARY KEY CLUSTERED (Knt_KntId)
+CONSTRAINT PK_Kontrahenci PRIMARY KEY CLUSTERED (Knt_KntId),
+CONSTRAINT UQ_Kontrahenci_Kod UNIQUE (Knt_Kod)
 );
 INSERT INTO CDN.Kontrahenci (Knt_Kod) VALUES (N'!NIEOKREŚLONY!');
