@@ -232,7 +232,7 @@ Public Module Module_OPT
                         ' A customer already saved under this NIP is used as it stands.
                         Dim Istniejacy As Object = Nothing
                         Try
-                            Istniejacy = Objekt.CreateObject("CDN.Kontrahenci").Item("Knt_Kod='" & _NIP_A.Replace("'", "''") & "'")
+                            Istniejacy = Objekt_Kontrahent.Item("Knt_Kod='" & _NIP_A.Replace("'", "''") & "'")
                         Catch ex As Exception
                         End Try
                         If Not IsNothing(Istniejacy) Then Return Istniejacy
