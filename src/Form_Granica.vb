@@ -52,7 +52,7 @@ Public Class Form_Granica
         ' Me.Tag is compared as a Boolean. When it is False the process terminates at once through
         ' End, before the table check and before the form is shown.
         If Me.Tag = False Then End
-        Tabeal_CDN_JK_Granica_TaxFree()
+        Tabela_CDN_JK_Granica_TaxFree()
 
     End Sub
 
@@ -352,11 +352,11 @@ Public Class Form_Granica
             Try
 
 
-                For Each _Rowxx As DataRow In _Tabela_Select.Rows
-                    TSL_Status.Text = "Eksportuję dokument " & _Rowxx("TrN_NumerPelny")
-                    NotifyIcon1.ShowBalloonTip(1500, Me.Text, "Rozpoczynam eksport danych..." & vbCrLf & vbCrLf & "Eksportuję dokument " & _Rowxx("TrN_NumerPelny"), ToolTipIcon.Info)
-                    _log.WriteLine(Format(Now, "yyyy-MM-dd HH:mm:ss") & " ; " & "Eksportuję dokument " & _Rowxx("TrN_NumerPelny"))
-                    Wyslij_Prod(_Rowxx("TrN_TrnID"), True)
+                For Each _Wiersz As DataRow In _Tabela_Select.Rows
+                    TSL_Status.Text = "Eksportuję dokument " & _Wiersz("TrN_NumerPelny")
+                    NotifyIcon1.ShowBalloonTip(1500, Me.Text, "Rozpoczynam eksport danych..." & vbCrLf & vbCrLf & "Eksportuję dokument " & _Wiersz("TrN_NumerPelny"), ToolTipIcon.Info)
+                    _log.WriteLine(Format(Now, "yyyy-MM-dd HH:mm:ss") & " ; " & "Eksportuję dokument " & _Wiersz("TrN_NumerPelny"))
+                    Wyslij_Prod(_Wiersz("TrN_TrnID"), True)
 
 
                     NotifyIcon1.ShowBalloonTip(1500, Me.Text, "Zakończono eksport danych." & vbCrLf & vbCrLf & blad, ToolTipIcon.Info)
@@ -557,11 +557,11 @@ Public Class Form_Granica
             Try
 
 
-                For Each _Rowxx As DataRow In _Tabela_Select.Rows
-                    TSL_Status.Text = "Eksportuję dokument " & _Rowxx("TrN_NumerPelny")
-                    NotifyIcon1.ShowBalloonTip(1500, Me.Text, "Rozpoczynam eksport danych..." & vbCrLf & vbCrLf & "Eksportuję dokument " & _Rowxx("TrN_NumerPelny"), ToolTipIcon.Info)
-                    _log.WriteLine(Format(Now, "yyyy-MM-dd HH:mm:ss") & " ; " & "Eksportuję dokument " & _Rowxx("TrN_NumerPelny"))
-                    Wyslij_Test(_Rowxx("TrN_TrnID"), True)
+                For Each _Wiersz As DataRow In _Tabela_Select.Rows
+                    TSL_Status.Text = "Eksportuję dokument " & _Wiersz("TrN_NumerPelny")
+                    NotifyIcon1.ShowBalloonTip(1500, Me.Text, "Rozpoczynam eksport danych..." & vbCrLf & vbCrLf & "Eksportuję dokument " & _Wiersz("TrN_NumerPelny"), ToolTipIcon.Info)
+                    _log.WriteLine(Format(Now, "yyyy-MM-dd HH:mm:ss") & " ; " & "Eksportuję dokument " & _Wiersz("TrN_NumerPelny"))
+                    Wyslij_Test(_Wiersz("TrN_TrnID"), True)
 
 
                     NotifyIcon1.ShowBalloonTip(1500, Me.Text, "Zakończono eksport danych." & vbCrLf & vbCrLf & blad, ToolTipIcon.Info)
@@ -666,7 +666,7 @@ Public Class Form_Granica
     ''' When minimised the form leaves the taskbar, and the tray icon handlers above are then the
     ''' way to restore it.
     ''' </summary>
-    Private Sub Form1_SizeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
+    Private Sub Form_Granica_SizeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
         If Me.WindowState = FormWindowState.Minimized Then
             Me.ShowInTaskbar = False
         Else
@@ -744,7 +744,7 @@ Public Class Form_Granica
     ''' different columns is left as it is. Nothing here makes JK_Granica_TaxFree_TrnID unique, and
     ''' the export queries' LEFT JOIN returns one result row per matching row of this table.
     ''' </summary>
-    Public Sub Tabeal_CDN_JK_Granica_TaxFree()
+    Public Sub Tabela_CDN_JK_Granica_TaxFree()
         Dim _tekst As String = ""
 
         _tekst &= "SET ANSI_NULLS ON" & vbCrLf

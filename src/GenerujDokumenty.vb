@@ -26,7 +26,7 @@ Module GenerujDokumenty
         End If
 
         ' The current status text is restored at the end.
-        Dim pom2 As String = Form_Granica.TSL_Status.Text
+        Dim Status_Przed As String = Form_Granica.TSL_Status.Text
         Form_Granica.Refresh()
         Form_Granica.TSL_Status.Text = "Potwierdzanie TF..."
         Form_Granica.DGV_Dok_Import.Visible = False
@@ -100,7 +100,7 @@ Module GenerujDokumenty
         Form_Granica.__czas = Form_Granica.Timer1.Interval / 1000
         Form_Granica.Refresh()
 
-        Form_Granica.TSL_Status.Text = pom2
+        Form_Granica.TSL_Status.Text = Status_Przed
     End Sub
 
     Public Sub Generuj_Dokumenty()

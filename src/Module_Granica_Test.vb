@@ -130,13 +130,13 @@ Module Module_Granica_Test
             wystawca.Adres = addr
             rachunki(0).Wystawca = wystawca
 
-            Dim aksWizyta As New pl.gov.granica.ModulSprzedazyTest()
+            Dim port As New pl.gov.granica.ModulSprzedazyTest()
 
-            aksWizyta.UseDefaultCredentials = True
-            aksWizyta.Credentials = New System.Net.NetworkCredential("<user>", "<password>")
+            port.UseDefaultCredentials = True
+            port.Credentials = New System.Net.NetworkCredential("<user>", "<password>")
 
             Try
-                Dim potwierdzenia() As pl.gov.granica.TRachunek = aksWizyta.PrzekazRachunkowTaxFreeDoPoczekalni(rachunki)
+                Dim potwierdzenia() As pl.gov.granica.TRachunek = port.PrzekazRachunkowTaxFreeDoPoczekalni(rachunki)
                 Wyslij_Test = potwierdzenia
 
 #Region "zapisanie eksportu dokumentu w bazie"
@@ -162,14 +162,14 @@ Module Module_Granica_Test
     ''' </summary>
     Public Function Odbierz_Test(ByVal pom_MM As Integer, ByVal pom_YYYY As Integer)
         Odbierz_Test = Nothing
-        Dim aksWizyta As New pl.gov.granica.ModulSprzedazyTest()
+        Dim port As New pl.gov.granica.ModulSprzedazyTest()
 
-        aksWizyta.UseDefaultCredentials = False
+        port.UseDefaultCredentials = False
         ' wyłączenie DefaultCredentials jest konieczne aby NetworkCredential działały
-        aksWizyta.Credentials = New System.Net.NetworkCredential("<user>", "<password>")
+        port.Credentials = New System.Net.NetworkCredential("<user>", "<password>")
 
         Try
-            Dim potwierdzenia() As pl.gov.granica.TPotwierdzeniaRachunkow = aksWizyta.PobierzPotwierdzenia_MMyyyy(pom_MM, pom_YYYY)
+            Dim potwierdzenia() As pl.gov.granica.TPotwierdzeniaRachunkow = port.PobierzPotwierdzenia_MMyyyy(pom_MM, pom_YYYY)
             Odbierz_Test = potwierdzenia
 
         Catch e As Exception
