@@ -177,11 +177,7 @@ Public Class Form_Granica
     ''' </summary>
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
 
-        Dim Status_Przed As String = TSL_Status.Text
         Me.Refresh()
-        Timer1.Enabled = False
-        Timer2.Enabled = False
-
         Timer1.Enabled = False
         Timer2.Enabled = False
         ' Test or production mode is read from the registry on every tick, so changing the
@@ -225,7 +221,7 @@ Public Class Form_Granica
         ' A backslash is appended whenever the last backslash is not the first character. The
         ' default "c:\" therefore becomes "c:\\", which Windows path parsing accepts.
         If InStrRev(_log_Sciezka, "\") <> 1 Then _log_Sciezka &= "\"
-        Dim _log As System.IO.TextWriter = New System.IO.StreamWriter((_log_Sciezka & "LOG_" & _log_Nazwa).ToString)
+        Dim _log As System.IO.TextWriter = New System.IO.StreamWriter(_log_Sciezka & "LOG_" & _log_Nazwa)
 
         Me.Refresh()
 
@@ -242,7 +238,6 @@ Public Class Form_Granica
             ' Refreshing the grid drops all ticks.
             If DGV_R.Cells(1).Value Then
                 Application.DoEvents()
-                Dim _SelW As String = ""
                 Dim _SelF As String = " TrN_TrnID, TrN_NumerPelny "
                 Dim _SelJ As String = "CDN.TraNag LEFT OUTER JOIN CDN.JK_Granica_TaxFree ON CDN.TraNag.TrN_TrNID = CDN.JK_Granica_TaxFree.JK_Granica_TaxFree_TrnID"
                 Dim _SelWHERE As String = " (TrN_TrnID=" & DGV_R.Cells(0).Value & ")"
@@ -311,7 +306,7 @@ Public Class Form_Granica
         Dim _log_Sciezka As String
         _log_Sciezka = JK_Bibliotekax_4.JK_Rejestry.Rejestr_Odczytaj("Folder plików log wymiany danych", False)
         If InStrRev(_log_Sciezka, "\") <> 1 Then _log_Sciezka &= "\"
-        Dim _log As System.IO.TextWriter = New System.IO.StreamWriter((_log_Sciezka & "LOG_" & _log_Nazwa).ToString)
+        Dim _log As System.IO.TextWriter = New System.IO.StreamWriter(_log_Sciezka & "LOG_" & _log_Nazwa)
 
         Me.Refresh()
 
@@ -324,8 +319,7 @@ Public Class Form_Granica
 
         Application.DoEvents()
 
-        Dim _SelW As String = ""
-        Dim _SelF As String = _SelW & " TrN_TrnID, TrN_NumerPelny "
+        Dim _SelF As String = " TrN_TrnID, TrN_NumerPelny "
         Dim _SelJ As String = "CDN.TraNag LEFT OUTER JOIN CDN.JK_Granica_TaxFree ON CDN.TraNag.TrN_TrNID = CDN.JK_Granica_TaxFree.JK_Granica_TaxFree_TrnID"
         ' The filter keeps documents dated on or after the configured start date (its quotes are
         ' doubled), of TrN_Rodzaj 345000, and not yet marked as exported. A missing
@@ -391,9 +385,6 @@ Public Class Form_Granica
     Private Sub Importuj_Dane(ByVal _Odswiez As Boolean)
 
 
-        Dim wrapper As New pl.gov.granica.www.ModulSprzedazy()
-        wrapper.UseDefaultCredentials = False
-        wrapper.Credentials = New Net.NetworkCredential(JK_Bibliotekax_4.JK_Rejestry.Rejestr_Odczytaj("Użytkownik", False).ToString, JK_Bibliotekax_4.JK_Rejestry.Rejestr_Odczytaj("Hasło", False).ToString)
         Dim XML_Odebrane() As pl.gov.granica.www.TPotwierdzeniaRachunkow = Odbierz_Prod(NumericUpDown_MM.Value, NumericUpDown_YYYY.Value)
 
         ' The confirmations are already fetched when this check runs. With a licence number of 1
@@ -451,7 +442,7 @@ Public Class Form_Granica
         Dim _log_Sciezka As String
         _log_Sciezka = JK_Bibliotekax_4.JK_Rejestry.Rejestr_Odczytaj("Folder plików log wymiany danych", False)
         If InStrRev(_log_Sciezka, "\") <> 1 Then _log_Sciezka &= "\"
-        Dim _log As System.IO.TextWriter = New System.IO.StreamWriter((_log_Sciezka & "LOG_" & _log_Nazwa).ToString)
+        Dim _log As System.IO.TextWriter = New System.IO.StreamWriter(_log_Sciezka & "LOG_" & _log_Nazwa)
 
         Me.Refresh()
 
@@ -527,7 +518,7 @@ Public Class Form_Granica
         Dim _log_Sciezka As String
         _log_Sciezka = JK_Bibliotekax_4.JK_Rejestry.Rejestr_Odczytaj("Folder plików log wymiany danych", False)
         If InStrRev(_log_Sciezka, "\") <> 1 Then _log_Sciezka &= "\"
-        Dim _log As System.IO.TextWriter = New System.IO.StreamWriter((_log_Sciezka & "LOG_" & _log_Nazwa).ToString)
+        Dim _log As System.IO.TextWriter = New System.IO.StreamWriter(_log_Sciezka & "LOG_" & _log_Nazwa)
 
         Me.Refresh()
 
@@ -593,9 +584,6 @@ Public Class Form_Granica
     ''' </summary>
     Private Sub Importuj_Dane_Test(ByVal _Odswiez As Boolean)
 
-        Dim wrapper As New pl.gov.granica.ModulSprzedazyTest()
-        wrapper.UseDefaultCredentials = False
-        wrapper.Credentials = New Net.NetworkCredential("test", "<password>")
         Dim XML_Odebrane() As pl.gov.granica.TPotwierdzeniaRachunkow = Odbierz_Test(NumericUpDown_MM.Value, NumericUpDown_YYYY.Value)
 
 
@@ -716,11 +704,7 @@ Public Class Form_Granica
     ''' for its duration.
     ''' </summary>
     Private Sub Button_Eksportuj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Eksportuj.Click
-        Dim Status_Przed As String = TSL_Status.Text
         Me.Refresh()
-        Timer1.Enabled = False
-        Timer2.Enabled = False
-
         Timer1.Enabled = False
         Timer2.Enabled = False
         If JK_Bibliotekax_4.JK_Rejestry.Rejestr_Odczytaj("Tryb testowy <Tak/Nie>", False).ToString.ToUpper <> "TAK" Then
@@ -862,11 +846,7 @@ Public Class Form_Granica
     ''' The manual import passes False, so received confirmations also generate documents.
     ''' </summary>
     Private Sub Button_Importuj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Importuj.Click
-        Dim Status_Przed As String = TSL_Status.Text
         Me.Refresh()
-        Timer1.Enabled = False
-        Timer2.Enabled = False
-
         Timer1.Enabled = False
         Timer2.Enabled = False
         If JK_Bibliotekax_4.JK_Rejestry.Rejestr_Odczytaj("Tryb testowy <Tak/Nie>", False).ToString.ToUpper <> "TAK" Then

@@ -59,7 +59,6 @@ Module GenerujDokumenty
                 Catch ex As Exception
                     ' A failed lookup leaves Dokument_obj as Nothing, which is reported below as a
                     ' missing document.
-                    Dim NOTHING_OBJECT As Object = ""
                 End Try
 
                 If Not IsNothing(Dokument_obj) Then

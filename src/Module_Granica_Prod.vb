@@ -44,7 +44,6 @@ Public Module Module_Granica_Prod
 
 
         If dTAB.Rows.Count > 0 Then
-            Dim prz As New pl.gov.granica.www.ModulSprzedazy()
             ' The service takes an array, but exactly one receipt is sent per call.
             Dim rach_lista As pl.gov.granica.www.TRachunek() = New pl.gov.granica.www.TRachunek(0) {}
 

@@ -28,12 +28,10 @@ Module Module_Granica_Test
         If Tabela_pom.Rows.Count > 0 Then
             Dim listaAsortymentow() As pl.gov.granica.TLAsortyment
 
-            Dim s As New pl.gov.granica.ModulSprzedazyTest()
-
             Dim rachunki() As pl.gov.granica.TRachunek = New pl.gov.granica.TRachunek(0) {}
 
             rachunki.SetValue(New pl.gov.granica.TRachunek(), 0)
-            rachunki(0).DataWystawienia = CDate(Tabela_pom.Rows(0).Item("TrN_DataDok"))
+            rachunki(0).DataWystawienia = Tabela_pom.Rows(0).Item("TrN_DataDok")
             rachunki(0).KodWaluty = JK_Null(Tabela_pom.Rows(0).Item("TrN_Waluta"), "PLN")
             ' A null currency and a blank one both fall back to PLN.
             rachunki(0).KodWaluty = IIf(rachunki(0).KodWaluty.Trim = "", "PLN", rachunki(0).KodWaluty)
@@ -91,7 +89,7 @@ Module Module_Granica_Test
             rachunki(0).Uwagi = ""
             ' The receipt value is the document's gross total in its currency, not a per-line
             ' value.
-            rachunki(0).Wartosc = CDec(Tabela_pom.Rows(0).Item("TrN_RazemBruttoWal"))
+            rachunki(0).Wartosc = Tabela_pom.Rows(0).Item("TrN_RazemBruttoWal")
 
             Dim wystawca As New pl.gov.granica.TWystawca()
             Dim addr As New pl.gov.granica.TAdres()
@@ -142,15 +140,15 @@ Module Module_Granica_Test
 #Region "zapisanie eksportu dokumentu w bazie"
                 ' The export row is written only after the service call returns without an
                 ' exception. A failed call leaves no record, so the document can be sent again.
-                Module_JK_Tabele.Tabela_Insert("CDN.JK_Granica_TaxFree", "JK_Granica_TaxFree_TrnID, JK_Granica_TaxFree_Eksport, JK_Granica_TaxFree_Data", dokID & "," & "1" & ",'" & Format(Now.Now, "yyyy-MM-dd HH:mm:ss") & "'", "JK_Granica_TaxFree_ID", "JK_Granica_TaxFree_ID", False, 0)
+                Module_JK_Tabele.Tabela_Insert("CDN.JK_Granica_TaxFree", "JK_Granica_TaxFree_TrnID, JK_Granica_TaxFree_Eksport, JK_Granica_TaxFree_Data", dokID & ",1,'" & Format(Now, "yyyy-MM-dd HH:mm:ss") & "'", "JK_Granica_TaxFree_ID", "JK_Granica_TaxFree_ID", False, 0)
 #End Region
             Catch e As Exception
                 Form_Granica.blad = "Eksport z błędami!" & vbCrLf & e.Message
                 ' The inner exception text is added only when one exists.
                 If Not IsNothing(e.InnerException) Then
-                    GenerujDokumenty.Komun("#C" & "Eksport z błędami! " & vbCrLf & e.Message & vbCrLf & e.InnerException.Message)
+                    GenerujDokumenty.Komun("#CEksport z błędami! " & vbCrLf & e.Message & vbCrLf & e.InnerException.Message)
                 Else
-                    GenerujDokumenty.Komun("#C" & "Eksport z błędami! " & vbCrLf & e.Message)
+                    GenerujDokumenty.Komun("#CEksport z błędami! " & vbCrLf & e.Message)
                 End If
             End Try
         End If
@@ -175,9 +173,9 @@ Module Module_Granica_Test
         Catch e As Exception
             Form_Granica.blad = "Import z błędami!" & vbCrLf & e.Message
             If Not IsNothing(e.InnerException) Then
-                GenerujDokumenty.Komun("#C" & "Import z błędami! " & vbCrLf & e.Message & vbCrLf & e.InnerException.Message)
+                GenerujDokumenty.Komun("#CImport z błędami! " & vbCrLf & e.Message & vbCrLf & e.InnerException.Message)
             Else
-                GenerujDokumenty.Komun("#C" & "Import z błędami! " & vbCrLf & e.Message)
+                GenerujDokumenty.Komun("#CImport z błędami! " & vbCrLf & e.Message)
             End If
             Odbierz_Test = Nothing
         End Try

@@ -178,8 +178,7 @@ Public Module Module_OPT
             JK_OPT_Nieokreslony = Objekt.CreateObject("CDN.Kontrahenci").Item("Knt_Kod='" & "!NIEOKREŚLONY!" & "'")
         End If
 
-        Dim Kontrahent As Object = Type.GetType("CDNHeal.Kontrahent")
-        Kontrahent = JK_OPT_Nieokreslony
+        Dim Kontrahent As Object = JK_OPT_Nieokreslony
         ' Spaces and dashes are removed, so "12-34 5" becomes "12345".
         Kontrahent.NipE = _NIP.Replace(" ", "").Replace("-", "").Trim
         ' The trimmed name is split into 50-character parts. A 120-character name fills Nazwa1
@@ -206,7 +205,7 @@ Public Module Module_OPT
     '-----------------------------------------------------------------------------
     Public Function JK_OPT_Dodaj_KNT(_czy_Nieokreslony As Boolean, _czy_Dodatkowe As Boolean, _Dodatkowe As String, _NIP As String, _Nazwa As String, _KodPocztowy As String, _Miasto As String, _Ulica As String) As Object
         Dim Objekt As Object
-        Dim Kontrahent As Object = Type.GetType("CDNHeal.Kontrahent")
+        Dim Kontrahent As Object
 
         ' The caller can force the generic customer. Otherwise, an empty NIP, an invalid NIP or
         ' any failure below falls back to it.
