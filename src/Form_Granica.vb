@@ -27,9 +27,9 @@ Public Class Form_Granica
     ''' to Rejestr_Odczytaj, so a label changed here must be changed at every read as well.
     ''' </summary>
     Public Sub New()
-        ' Ta wywołanie jest wymagane przez projektanta
+        ' To wywołanie jest wymagane przez projektanta
           InitializeComponent()
-        ' Tutaj lub po wywołaniu anInitializeComponent f() można coś dodać.
+        ' Tutaj lub po wywołaniu InitializeComponent() można coś dodać.
          JK_Bibliotekax_4.JK_Module1.DGV_Par_Dodatkowe = New ArrayList
          JK_Bibliotekax_4.JK_Module1.DGV_Par_Dodatkowe.Add(New String() {"Tryb testowy <Tak/Nie>", "Tak"})
         JK_Bibliotekax_4.JK_Module1.DGV_Par_Dodatkowe.Add(New String() {"Użytkownik", "xxx"})
@@ -325,8 +325,8 @@ Public Class Form_Granica
         ' doubled), of TrN_Rodzaj 345000, and not yet marked as exported. A missing
         ' JK_Granica_TaxFree row (NULL after the LEFT JOIN) counts as not exported. "Tak" in the
         ' buffer parameter admits every TrN_Bufor value except -1; any other value admits only 0.
-        ' The same WHERE text is repeated at 951, 1132, 1135, 1255 and 1258, so the grid shows
-        ' exactly what an automatic run sends only while all six copies stay identical.
+        ' The same WHERE text is repeated below and in Button_Odswiez_Click and Eksportuj_Dane_Test,
+        ' so the grid shows exactly what an automatic run sends only while all six copies stay identical.
         Dim _SelWHERE As String = "                                                                  (CDN.TraNag.TrN_DataDok >= '" & Replace(CStr(JK_Bibliotekax_4.JK_Rejestry.Rejestr_Odczytaj("Eksportuj TaxFree od dnia <rrrr-mm-dd>", False)), "'", "''") & "') AND  (TrN_Rodzaj = 345000) " & IIf(JK_Bibliotekax_4.JK_Rejestry.Rejestr_Odczytaj("Czy wysylac TF w buforze <Tak/Nie>", False).ToString.ToUpper.Trim = "TAK", " and (TrN_Bufor <> -1) ", " and (TrN_Bufor = 0) ") & " AND (CDN.JK_Granica_TaxFree.JK_Granica_TaxFree_Eksport IS NULL OR CDN.JK_Granica_TaxFree.JK_Granica_TaxFree_Eksport = 0)"
 
 
@@ -403,7 +403,7 @@ Public Class Form_Granica
                     If _transakcja.NrRachunku <> "" Then
                         If TextBox_Szukaj_Import.Text.Trim <> "" Then
                            
-                            ' This uses InStr on the raw strings, while the test path (1193)
+                            ' This uses InStr on the raw strings, while the test path
                             ' uppercases both sides first.
                             If (InStr(_transakcja.NrRachunku,TextBox_Szukaj_Import.Text.Trim))<>0 Then
                                 Dim _rowx As Int32 = Me.DGV_Dok_Import.Rows.Add(1)
