@@ -895,33 +895,3 @@ Namespace pl.gov.granica
         I
     End Enum
 End Namespace
-
-Namespace pl.gov.granica.www
-    
-    ''' <summary>
-    ''' This class has the same shape as the one of this name in the enclosing namespace.
-    ''' TPotwierdzeniaRachunkow here resolves to the type declared in that enclosing namespace.
-    ''' </summary>
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.7.3062.0"),  _
-     System.Diagnostics.DebuggerStepThroughAttribute(),  _
-     System.ComponentModel.DesignerCategoryAttribute("code")>  _
-    Public Class PobierzPotwierdzenia_ddMMyyyyCompletedEventArgs
-        Inherits System.ComponentModel.AsyncCompletedEventArgs
-        
-        Private results() As Object
-        
-        Friend Sub New(ByVal results() As Object, ByVal exception As System.Exception, ByVal cancelled As Boolean, ByVal userState As Object)
-            MyBase.New(exception, cancelled, userState)
-            Me.results = results
-        End Sub
-        
-        Public ReadOnly Property Result() As TPotwierdzeniaRachunkow()
-            Get
-                Me.RaiseExceptionIfNecessary
-                ' The call throws before the cast if the call failed or was cancelled. It yields
-                ' Nothing when the response held no array.
-                Return CType(Me.results(0),TPotwierdzeniaRachunkow())
-            End Get
-        End Property
-    End Class
-End Namespace
